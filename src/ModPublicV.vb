@@ -13,4 +13,12 @@ Module modPublicV
     Public blnAllowSend As Boolean = False
     Public strAttachments As String = ""
 
+    ''' <summary>
+    ''' An empty licence is invalid without asking; any other is checked with the licence server.
+    ''' </summary>
+    Public Function ValidateLicense(strLicenseInfo As String) As Boolean
+        If strLicenseInfo = "" Then Return False
+        Return LicenseServer.Validate(strLicenseInfo)
+    End Function
+
 End Module

@@ -11,8 +11,8 @@ Public Class SendMail
     Public blnEnableFileCopy As Boolean = False
     Private Sub SendMail_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Find out whether delayed sent is enabled
-        blnEnableSendCounter = GetSetting("ConfirmSend", "Send", "delay", False)
-        blnEnableFileCopy = GetSetting("ConfirmSend", "Send", "copy", False)
+        blnEnableSendCounter = GetSetting("ConfirmSend", "Send", "Delay", False)
+        blnEnableFileCopy = GetSetting("ConfirmSend", "Send", "Copy", False)
         If blnEnableFileCopy = True Then
             chkFile.Visible = True
         Else
@@ -232,7 +232,7 @@ Public Class SendMail
             ' On success olAttachment is already Nothing, so a release only happens after an
             ' exception.
             If Not IsNothing(olAttachment) Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(olAttachment)
+                If System.Runtime.InteropServices.Marshal.IsComObject(olAttachment) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(olAttachment)
             End If
         End Try
     End Sub

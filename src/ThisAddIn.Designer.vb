@@ -129,3 +129,14 @@ Partial Public NotInheritable Class ThisAddIn
         MyBase.OnShutdown()
     End Sub
 End Class
+
+<Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>
+Friend NotInheritable Class Globals
+
+    Private Sub New()
+    End Sub
+
+    Friend Shared Property ThisAddIn As ThisAddIn
+
+    Friend Shared Property Factory As Global.Microsoft.Office.Tools.Outlook.Factory
+End Class

@@ -115,11 +115,11 @@ ByVal intEmailType As Integer)
                             Next
                         End If
                     Finally
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oAE)
+                        If System.Runtime.InteropServices.Marshal.IsComObject(oAE) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oAE)
                     End Try
                 End If
             Finally
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oTempRecipient) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
             End Try
         End If
 
@@ -156,11 +156,11 @@ ByRef oTempRecipient As Recipient)
                         'add email address for specific email account
                         frmSendMeeting.lstTo.Items.Add(strEmailAddress, True)
                     Finally
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oAE)
+                        If System.Runtime.InteropServices.Marshal.IsComObject(oAE) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oAE)
                     End Try
                 End If
             Finally
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oTempRecipient) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
             End Try
         End If
 
@@ -598,23 +598,23 @@ ByRef oTempRecipient As Recipient)
 
 
             If IsNothing(oTempMeetingItem) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempMeetingItem)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oTempMeetingItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempMeetingItem)
             End If
             If IsNothing(oTempAppointmentItem) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempAppointmentItem)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oTempAppointmentItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempAppointmentItem)
             End If
             If IsNothing(olTempMailItem) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(olTempMailItem)
+                If System.Runtime.InteropServices.Marshal.IsComObject(olTempMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(olTempMailItem)
 
             End If
             If IsNothing(oTempRecipient) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oTempRecipient) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
             End If
             If IsNothing(oAttachment) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oAttachment)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oAttachment) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oAttachment)
             End If
             If IsNothing(oMailItem) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
             End If
 
 
@@ -750,10 +750,10 @@ ByRef oTempRecipient As Recipient)
             frmSendMeeting = Nothing
 
             If IsNothing(oMeetingItem) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oMeetingItem)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oMeetingItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMeetingItem)
             End If
             If IsNothing(oMailItem) = False Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
             End If
 
             If blnAllowSend = True Then 'makes SuperLook reactive flaky in new Outlook versions.
@@ -776,7 +776,7 @@ ByRef oTempRecipient As Recipient)
                 Try
                     Return oExchUser.GetType.InvokeMember("PrimarySmtpAddress", System.Reflection.BindingFlags.GetProperty, Nothing, oExchUser, New Object() {}).ToString
                 Finally
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oExchUser)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(oExchUser) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oExchUser)
                 End Try
             Else
                 Dim oRecipient As Recipient = Application.Session.CreateRecipient(oEntry.Address)
@@ -791,7 +791,7 @@ ByRef oTempRecipient As Recipient)
                     Else
                         Dim strPropAddress As String
                         strPropAddress = GetSMTPAddressForRecipients(oRecipient)
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecipient) 'cleanup
+                        If System.Runtime.InteropServices.Marshal.IsComObject(oRecipient) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecipient) 'cleanup
                         Return strPropAddress
                     End If
                 Else
@@ -832,7 +832,7 @@ ByRef oTempRecipient As Recipient)
 
                                 oCntctList = Nothing
                             Else
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(oItem)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(oItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oItem)
                                 ' oContacts don't release, needs to be available after the loop
                             End If
 
@@ -840,14 +840,14 @@ ByRef oTempRecipient As Recipient)
 
                         ' Set to Nothing right after release so the Finally below does not release
                         ' the same collection a second time.
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oContacts)
+                        If System.Runtime.InteropServices.Marshal.IsComObject(oContacts) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oContacts)
                         oContacts = Nothing
                         Return strSMTPAddress
 
                     Finally
-                        If Not IsNothing(oContacts) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oContacts)
-                        If Not IsNothing(oFolder) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oFolder)
-                        If Not IsNothing(oNameSpace) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oNameSpace)
+                        If Not IsNothing(oContacts) Then If System.Runtime.InteropServices.Marshal.IsComObject(oContacts) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oContacts)
+                        If Not IsNothing(oFolder) Then If System.Runtime.InteropServices.Marshal.IsComObject(oFolder) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oFolder)
+                        If Not IsNothing(oNameSpace) Then If System.Runtime.InteropServices.Marshal.IsComObject(oNameSpace) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oNameSpace)
                     End Try
                 End If
             End If

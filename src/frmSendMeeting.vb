@@ -5,7 +5,7 @@ Public Class frmSendMeeting
     Public lngSend As Long = 10
     Public blnEnableSendCounter As Boolean = False
     Private Sub frmSendMeeting_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        blnEnableSendCounter = GetSetting("ConfirmSend", "Send", "delay", False)
+        blnEnableSendCounter = GetSetting("ConfirmSend", "Send", "Delay", False)
         If blnEnableSendCounter = True Then
             cmdSend.Text = "Send (" & lngSend & ")"
             tmrSend.Enabled = True
@@ -186,10 +186,10 @@ Public Class frmSendMeeting
 
                 Tstart.Value = oMeetingItem.GetAssociatedAppointment(False).Start
                 Tend.Value = oMeetingItem.GetAssociatedAppointment(False).End
-                ' Rounds up to the next half hour, so 14:10 gives 14:30 and 14:40 gives 15:00,
-                ' with the end 30 minutes later.
+                ' Rounds up to the next half hour, so 14:10 gives 14:30, 14:40 gives 15:00 and
+                ' 23:40 gives 0:00, with the end 30 minutes later.
                 Tstart.Value = "#" & Date.Today & " " & IIf(Minute(Now) >= 30,
-                                                           Hour(Now) + 1,
+                                                           (Hour(Now) + 1) Mod 24,
                                                            Hour(Now)) & ":" &
                                                            IIf(Minute(Now) < 30,
                                                            "30", "00") & "#"

@@ -5,9 +5,9 @@ Public Class RibConfirm
     Private Sub RibConfirm_Load(ByVal sender As System.Object, ByVal e As RibbonUIEventArgs) Handles MyBase.Load
         ' GetSetting returns a string, converted to Boolean here; when nothing is saved yet,
         ' confirmation starts on and both options off.
-        chkConfirm.Checked = GetSetting("ConfirmSend", "Send", "confirm", True)
-        chkDelay.Checked = GetSetting("ConfirmSend", "Send", "delay", False)
-        chkCopy.Checked = GetSetting("ConfirmSend", "Send", "copy", False)
+        chkConfirm.Checked = GetSetting("ConfirmSend", "Send", "Confirm", True)
+        chkDelay.Checked = GetSetting("ConfirmSend", "Send", "Delay", False)
+        chkCopy.Checked = GetSetting("ConfirmSend", "Send", "Copy", False)
         ' Delay and filing only apply while confirmation is on, so they are cleared and locked
         ' when it is off.
         If Not chkConfirm.Checked Then
