@@ -9,9 +9,7 @@ Public MustInherit Class AddInTest
     Implements IDisposable
 
     Protected Const BypassQuestion As String = "By choosing to bypass the delayed send, you acknowledge that you are sending this email immediately and waive any right to cancel or recall the email. Please ensure that the email content and recipients are correct before proceeding."
-    Private Shared ReadOnly SettingNames As String() = {"Confirm", "Delay", "Copy", "Data"}
-
-    Private ReadOnly savedSettings As String()
+    Private ReadOnly savedSettings As String(,) = GetAllSettings("ConfirmSend", "Send")
     Private ReadOnly pending As New List(Of (Key As String, Act As Func(Of Form, Boolean)))
     Private WithEvents watcher As New Timer With {.Interval = 100}
     Private idleTicks As Integer
@@ -22,7 +20,6 @@ Public MustInherit Class AddInTest
     Protected ReadOnly Seen As New List(Of String)
 
     Protected Sub New()
-        savedSettings = SettingNames.Select(Function(name) GetSetting("ConfirmSend", "Send", name, Nothing)).ToArray()
         ClearSettings()
         watcher.Start()
     End Sub
@@ -31,8 +28,8 @@ Public MustInherit Class AddInTest
         watcher.Dispose()
         If Host IsNot Nothing Then Host.Unload()
         ClearSettings()
-        For i As Integer = 0 To SettingNames.Length - 1
-            If savedSettings(i) IsNot Nothing Then SaveSetting("ConfirmSend", "Send", SettingNames(i), savedSettings(i))
+        For i As Integer = 0 To If(savedSettings Is Nothing, -1, savedSettings.GetUpperBound(0))
+            SaveSetting("ConfirmSend", "Send", savedSettings(i, 0), savedSettings(i, 1))
         Next
     End Sub
 
