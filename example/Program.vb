@@ -57,7 +57,7 @@ Module Program
         Next
     End Sub
 
-    ''' <summary>Adds each --exchange user to the directory; returns whether the item was sent.</summary>
+    ''' <summary>Adds each --exchange user to the directory; what it returns tells whether the item reached Sent Items.</summary>
     Private Function Prepare(outlook As Application) As Func(Of Boolean)
         For Each entry As String In Values("--exchange")
             Dim parts As String() = entry.Split("="c)
