@@ -92,9 +92,7 @@ Public MustInherit Class AddInTest
         If open.Count = 0 Then Return
         idleTicks += 1
         If pending.Count = 0 OrElse idleTicks > 200 Then
-            Seen.Add("unanswered: " & String.Join(", ", open.Select(Function(f) If(MessageOf(f), f.Text))))
-            pending.Clear()
-            open.ForEach(Sub(f) f.Close())
+            GiveUp("unanswered: " & String.Join(", ", open.Select(AddressOf Describe)))
             Return
         End If
         Dim form As Form = open.LastOrDefault(Function(f) f.Text = pending(0).Key OrElse MessageOf(f) = pending(0).Key)
@@ -104,7 +102,7 @@ Public MustInherit Class AddInTest
         Dim [step] = pending(0)
         pending.RemoveAt(0)
         Dim at As Integer = Seen.Count
-        Dim seenAs As String = If(MessageOf(form), form.Text)
+        Dim seenAs As String = Describe(form)
         Dim acted As Boolean
         Using nested As New Timer With {.Interval = 100}
             AddHandler nested.Tick, AddressOf watcher_Tick
@@ -112,8 +110,7 @@ Public MustInherit Class AddInTest
             Try
                 acted = [step].Act(form)
             Catch ex As Exception
-                Seen.Add("failed: " & ex.ToString())
-                Application.OpenForms.Cast(Of Form)().ToList().ForEach(Sub(f) f.Close())
+                GiveUp("failed: " & ex.ToString())
                 Return
             End Try
         End Using
@@ -124,6 +121,18 @@ Public MustInherit Class AddInTest
             pending.Insert(0, [step])
         End If
     End Sub
+
+    ''' <summary>Records why, drops the answers still waiting and closes every dialog.</summary>
+    Private Sub GiveUp(reason As String)
+        Seen.Add(reason)
+        pending.Clear()
+        Application.OpenForms.Cast(Of Form)().ToList().ForEach(Sub(f) f.Close())
+    End Sub
+
+    ''' <summary>A message box by its message, a form by its title.</summary>
+    Private Shared Function Describe(form As Form) As String
+        Return If(MessageOf(form), form.Text)
+    End Function
 
     Private Shared Function MessageOf(form As Form) As String
         Return form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(form)
