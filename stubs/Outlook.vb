@@ -162,7 +162,7 @@ Namespace Microsoft.Office.Interop.Outlook
             Return Nothing
         End Function
 
-        Private Shared Function Same(a As String, b As String) As Boolean
+        Friend Shared Function Same(a As String, b As String) As Boolean
             Return String.Equals(a, b, StringComparison.OrdinalIgnoreCase)
         End Function
     End Class
@@ -178,7 +178,7 @@ Namespace Microsoft.Office.Interop.Outlook
         ''' <summary>The subfolder of that name, or Nothing.</summary>
         Default Public ReadOnly Property Item(name As String) As MAPIFolder
             Get
-                Return list.Find(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase))
+                Return list.Find(Function(f) [NameSpace].Same(f.Name, name))
             End Get
         End Property
 
