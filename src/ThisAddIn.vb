@@ -455,7 +455,7 @@ ByRef oTempRecipient As Recipient)
                         ' set the width of the one column to fill the lst
                         intCounter = 0
                         With frmSendEmail
-                            .lstFiles.Columns(0).Width = .lstFiles.Width - 500
+                            .lstFiles.Columns(0).Width = .lstFiles.ClientSize.Width
                             .lstFiles.View = System.Windows.Forms.View.Details
                         End With
                         oAttachment = Nothing

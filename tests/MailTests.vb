@@ -6,14 +6,19 @@ Public Class MailTests
         Load()
         Dim mail As Outlook.MailItem = NewMail("ann@example.com;bob@example.com", "carl@example.com", "dora@example.com", {"report.pdf"})
         Dim shown As String = Nothing
+        Dim fileColumn, fileArea As Integer
         Answer(("Confirm Sending", Function(f)
                                        shown = Listed(f)
+                                       Dim files As ListView = Find(Of ListView)(f, "lstFiles")
+                                       fileColumn = files.Columns(0).Width
+                                       fileArea = files.ClientSize.Width
                                        Find(Of CheckedListBox)(f, "lstTo").SetItemChecked(1, False)
                                        Return Click(f, "cmdSend")
                                    End Function))
         mail.Send()
 
         Assert.Equal("lstTo: ann@example.com+ bob@example.com+ | lstCC: carl@example.com+ | lstBCC: dora@example.com+ | lstFiles: report.pdf+", shown)
+        Assert.Equal(fileArea, fileColumn)
         Assert.Equal({"ann@example.com", "carl@example.com", "dora@example.com"}, {mail.To, mail.CC, mail.BCC})
         Assert.Equal(1, SentCount())
     End Sub
