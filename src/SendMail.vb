@@ -88,7 +88,7 @@ Public Class SendMail
             ' OK, timer is disabled because counter raches zero? Check if it the CMD Send button is still showing
             ' send(xx)?
             ' if not, then someone has overrode by pressing the send button
-            If MsgBox("By choosing to bypass the delayed send, you acknowledge that you are sending this email immediately and waive any right to cancel or recall the email. Please ensure that the email content and recipients are correct before proceeding.", vbCritical + vbYesNo + vbDefaultButton2 + vbQuestion, "Bypassing Delayed Send") = vbNo Then
+            If MsgBox("By choosing to bypass the delayed send, you acknowledge that you are sending this email immediately and waive any right to cancel or recall the email. Please ensure that the email content and recipients are correct before proceeding.", vbCritical + vbYesNo + vbDefaultButton2, "Bypassing Delayed Send") = vbNo Then
                 ' Answering No restarts the countdown from its current value rather than from 10.
                 tmrSend.Enabled = True
                 blnSend = False
@@ -216,6 +216,8 @@ Public Class SendMail
                         With New Process
                             .StartInfo.FileName = strOpenFile
                             .Start()
+                            ' The program that opens the file keeps running; only this handle to it is released.
+                            .Dispose()
                         End With
                     End If
 

@@ -35,8 +35,8 @@ Public NotInheritable Class ThisAddIn
     ''' <summary>
     ''' Adds one recipient's address or addresses to the To, CC or BCC list, with 1, 2 or 3 choosing
     ''' the list. Any other value adds nothing. The address entry and the recipient are both
-    ''' released on the way out, so the caller must not use the recipient it passed in after this
-    ''' call.
+    ''' released on the way out, and the caller's variable is set to Nothing, so the caller cannot
+    ''' use or release that recipient again after this call.
     ''' </summary>
     Private Sub PopulateSendEmail(ByRef frmSendEmail As SendMail,
 ByRef oTempRecipient As Recipient,
@@ -120,6 +120,7 @@ ByVal intEmailType As Integer)
                 End If
             Finally
                 If System.Runtime.InteropServices.Marshal.IsComObject(oTempRecipient) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempRecipient)
+                oTempRecipient = Nothing
             End Try
         End If
 
@@ -266,6 +267,8 @@ ByRef oTempRecipient As Recipient)
                 End If
 
                 If blnContinue Then
+                    ' The form made with the declaration is never shown, so it is disposed here.
+                    frmSendEmail.Dispose()
                     'make the sendemail form
                     frmSendEmail = New SendMail()
 
@@ -593,7 +596,9 @@ ByRef oTempRecipient As Recipient)
         Finally
 
             'release objecrs to free memory
+            frmSendEmail.Dispose()
             frmSendEmail = Nothing
+            frmLicense.Dispose()
             frmLicense = Nothing
 
 
@@ -614,7 +619,10 @@ ByRef oTempRecipient As Recipient)
                 If System.Runtime.InteropServices.Marshal.IsComObject(oAttachment) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oAttachment)
             End If
             If IsNothing(oMailItem) = False Then
-                If System.Runtime.InteropServices.Marshal.IsComObject(oMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
+                ' oMailItem holds the same wrapper as olTempMailItem, released above, so that one
+                ' is only cleared.
+                If oMailItem IsNot olTempMailItem Then If System.Runtime.InteropServices.Marshal.IsComObject(oMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
+                oMailItem = Nothing
             End If
 
 
@@ -750,10 +758,17 @@ ByRef oTempRecipient As Recipient)
             frmSendMeeting = Nothing
 
             If IsNothing(oMeetingItem) = False Then
-                If System.Runtime.InteropServices.Marshal.IsComObject(oMeetingItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMeetingItem)
+                ' oMeetingItem is the caller's oTempMeetingItem, which ItemSend releases, so it is
+                ' only cleared here.
+                If oMeetingItem IsNot oTempMeetingItem Then If System.Runtime.InteropServices.Marshal.IsComObject(oMeetingItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMeetingItem)
+                oMeetingItem = Nothing
             End If
             If IsNothing(oMailItem) = False Then
                 If System.Runtime.InteropServices.Marshal.IsComObject(oMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
+                oMailItem = Nothing
+            End If
+            If IsNothing(oTempAppointmentItem) = False Then
+                If System.Runtime.InteropServices.Marshal.IsComObject(oTempAppointmentItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTempAppointmentItem)
             End If
 
             If blnAllowSend = True Then 'makes SuperLook reactive flaky in new Outlook versions.

@@ -123,7 +123,7 @@ Public Class frmSendMeeting
             If lngSend > 0 And lngSend <= 10 And blnGo Then
                 tmrSend.Enabled = False
                 Dim sResponse As MsgBoxResult
-                sResponse = MsgBox(("By choosing to bypass the delayed send, you acknowledge that you are sending this email immediately and waive any right to cancel or recall the email. Please ensure that the email content and recipients are correct before proceeding."), vbDefaultButton2 + vbQuestion + vbYesNo + vbCritical, "Bypassing Delayed Send")
+                sResponse = MsgBox(("By choosing to bypass the delayed send, you acknowledge that you are sending this email immediately and waive any right to cancel or recall the email. Please ensure that the email content and recipients are correct before proceeding."), vbDefaultButton2 + vbYesNo + vbCritical, "Bypassing Delayed Send")
 
                 Select Case sResponse
                     ' Declining resumes the countdown from where it paused and does not send.
