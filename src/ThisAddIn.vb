@@ -24,12 +24,12 @@ Public NotInheritable Class ThisAddIn
 
     Private Sub ThisAddIn_Startup() Handles Me.Startup
 
-        Dim smtpFolder As MAPIFolder
+        Dim sentFolder As MAPIFolder
         ' Only the default Sent Items folder is watched, so mail saved to any other folder after
         ' sending is never copied.
-        smtpFolder = Application.Session.GetDefaultFolder(OlDefaultFolders.olFolderSentMail)
+        sentFolder = Application.Session.GetDefaultFolder(OlDefaultFolders.olFolderSentMail)
 
-        sentItems = smtpFolder.Items
+        sentItems = sentFolder.Items
     End Sub
 
     ''' <summary>
@@ -181,7 +181,7 @@ ByRef oTempRecipient As Recipient)
         ' Each list shown below adds 80 to this, and the form height and bottom controls then
         ' shift by the total. With To and attachments, -100 + 80 + 80 = 60, so the form grows by
         ' 60. With To only, -100 + 80 = -20, so the form shrinks by 20.
-        Dim lngPropTagIncrement As Long = -100
+        Dim lngHeightIncrement As Long = -100
 
         Dim oTempMeetingItem As MeetingItem
         Dim oTempAppointmentItem As AppointmentItem
@@ -313,7 +313,7 @@ ByRef oTempRecipient As Recipient)
                         Next
                         ' size it to enough for 1-3 users
 
-                        lngPropTagIncrement = lngPropTagIncrement + 80
+                        lngHeightIncrement = lngHeightIncrement + 80
 
                         'set 'To' box to modified size and position
                         frmSendEmail.lstTo.Visible = True
@@ -358,7 +358,7 @@ ByRef oTempRecipient As Recipient)
 
                         End If
 
-                        lngPropTagIncrement = lngPropTagIncrement + 80
+                        lngHeightIncrement = lngHeightIncrement + 80
                     End If
 
                     'BCC
@@ -385,7 +385,7 @@ ByRef oTempRecipient As Recipient)
                         Next
 
                         ' size it to enough for 1-3 users
-                        lngPropTagIncrement = lngPropTagIncrement + 80
+                        lngHeightIncrement = lngHeightIncrement + 80
 
                         'set 'bcc' box to modified size and position
                         'change to dynamic
@@ -488,7 +488,7 @@ ByRef oTempRecipient As Recipient)
                         frmSendEmail.lstFiles.Visible = True
                         frmSendEmail.lstFiles.Height = 76
                         frmSendEmail.lblFiles.Visible = True
-                        lngPropTagIncrement = lngPropTagIncrement + 80
+                        lngHeightIncrement = lngHeightIncrement + 80
                         frmSendEmail.lblFiles.Height = 18
                     Else
                         ' doesn't have any attachments
@@ -503,13 +503,13 @@ ByRef oTempRecipient As Recipient)
 
                     'set the height of the form to be the original height plus
                     'the height of the list growth
-                    frmSendEmail.Height = lngPropTagIncrement + frmSendEmail.Height
+                    frmSendEmail.Height = lngHeightIncrement + frmSendEmail.Height
 
                     'move the buttons and logo down to keep them all at the bottom
-                    frmSendEmail.cmdCancel.Top = frmSendEmail.cmdCancel.Top + lngPropTagIncrement
-                    frmSendEmail.cmdSend.Top = frmSendEmail.cmdSend.Top + lngPropTagIncrement
-                    frmSendEmail.pbLogo.Top = frmSendEmail.pbLogo.Top + lngPropTagIncrement
-                    frmSendEmail.txtGDPR.Top = frmSendEmail.txtGDPR.Top + lngPropTagIncrement
+                    frmSendEmail.cmdCancel.Top = frmSendEmail.cmdCancel.Top + lngHeightIncrement
+                    frmSendEmail.cmdSend.Top = frmSendEmail.cmdSend.Top + lngHeightIncrement
+                    frmSendEmail.pbLogo.Top = frmSendEmail.pbLogo.Top + lngHeightIncrement
+                    frmSendEmail.txtGDPR.Top = frmSendEmail.txtGDPR.Top + lngHeightIncrement
 
                     blnAllowSend = False
                     frmSendEmail.ShowDialog()
@@ -679,7 +679,7 @@ ByRef oTempRecipient As Recipient)
         Dim blnContinue As Boolean = True
         Dim intCounter As Integer = 0
 
-        Dim lngPropTagIncrement As Long = -100
+        Dim lngHeightIncrement As Long = -100
 
         Dim oTempRecipient As Recipient
 
@@ -716,7 +716,7 @@ ByRef oTempRecipient As Recipient)
 
                 Next
                 ' -100 + 100 = 0, so the meeting form keeps its designer height.
-                lngPropTagIncrement = lngPropTagIncrement + 100
+                lngHeightIncrement = lngHeightIncrement + 100
 
                 'get the start and end time for the meeting
                 'and populate the date and time selectors
@@ -734,7 +734,7 @@ ByRef oTempRecipient As Recipient)
 
                 blnAllowSend = False
                 ' size it to enough for 1-3 users
-                frmSendMeeting.Height = (lngPropTagIncrement) + frmSendMeeting.Height
+                frmSendMeeting.Height = (lngHeightIncrement) + frmSendMeeting.Height
 
                 frmSendMeeting.ShowDialog()
                 If blnAllowSend = False Then

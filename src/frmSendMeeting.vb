@@ -40,25 +40,25 @@ Public Class frmSendMeeting
         End If
         Try
             Dim Filepath = System.Deployment.Application.ApplicationDeployment.CurrentDeployment.UpdateLocation.ToString
-            Dim FullFilename As String = System.IO.Path.GetDirectoryName(Filepath)
+            Dim LogoFolder As String = System.IO.Path.GetDirectoryName(Filepath)
             ' Keeps the path from "C:\" onward; with no "C:\" InStr gives 0, Mid throws, and the
             ' fixed folder below is tried instead.
-            FullFilename = Mid(FullFilename, InStr(FullFilename, "C:\"))
+            LogoFolder = Mid(LogoFolder, InStr(LogoFolder, "C:\"))
 
-            If System.IO.File.Exists(FullFilename + "\logo.png") = True Then
+            If System.IO.File.Exists(LogoFolder + "\logo.png") = True Then
                 ' The designer image is disposed before replacement so its file handle and memory
                 ' are released.
                 pbLogo.Image.Dispose()
-                pbLogo.Image = System.Drawing.Image.FromFile(FullFilename + "\logo.png")
+                pbLogo.Image = System.Drawing.Image.FromFile(LogoFolder + "\logo.png")
             End If
         Catch ex As Exception
             Try
 
-                Dim FullFilename As String = "C:\Program Files\ConfirmSend"
-                FullFilename = Mid(FullFilename, InStr(FullFilename, "C:\"))
-                If System.IO.File.Exists(FullFilename + "\logo.png") = True Then
+                Dim LogoFolder As String = "C:\Program Files\ConfirmSend"
+                LogoFolder = Mid(LogoFolder, InStr(LogoFolder, "C:\"))
+                If System.IO.File.Exists(LogoFolder + "\logo.png") = True Then
                     pbLogo.Image.Dispose()
-                    pbLogo.Image = System.Drawing.Image.FromFile(FullFilename + "\logo.png")
+                    pbLogo.Image = System.Drawing.Image.FromFile(LogoFolder + "\logo.png")
                 End If
             Catch ex2 As Exception
 
