@@ -19,7 +19,7 @@ Public Class SendMail
             chkFile.Visible = False
         End If
         If blnEnableSendCounter = True Then
-            cmdSend.Text = "Send (" & CStr(lngSend) & ")"
+            cmdSend.Text = "Send (" & lngSend & ")"
             ' The interval is 1000 ms, so each tick takes one second off lngSend.
             tmrSend.Enabled = True
         Else
@@ -167,7 +167,6 @@ Public Class SendMail
     Private Sub ScaleForm(WindowsForm As Form)
         Using gr As Graphics = WindowsForm.CreateGraphics()
             Dim FactorX As Single = 1.0F
-            Dim FactorY As Single = 1.0F
 
             If gr.DpiX > 96.0F Then
                 FactorX = gr.DpiX / 96.0F
@@ -279,7 +278,7 @@ Public Class SendMail
     Private Sub tmrSend_Tick(sender As Object, e As EventArgs) Handles tmrSend.Tick
         ' take 1 second off 10 second delay
         lngSend = lngSend - 1
-        cmdSend.Text = "Send (" & CStr(lngSend) & ")"
+        cmdSend.Text = "Send (" & lngSend & ")"
         ' Once the count hits 0, a Send click goes through without the bypass prompt.
         If lngSend = 0 Then
             cmdSend.Text = "Send"

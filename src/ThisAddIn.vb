@@ -186,7 +186,6 @@ ByRef oTempRecipient As Recipient)
         Dim oTempMeetingItem As MeetingItem
         Dim oTempAppointmentItem As AppointmentItem
         Dim olTempMailItem As MailItem
-        Dim oCurrentMailItem As MailItem
         Dim oTempRecipient As Recipient
         Dim oAttachment As Attachment
         Dim frmSendEmail As New SendMail
@@ -225,7 +224,6 @@ ByRef oTempRecipient As Recipient)
                 If Item.class = OutlookEnum.olMail Then
                     olTempMailItem = Item
                     oMailItem = olTempMailItem
-                    oCurrentMailItem = Item
                     If olTempMailItem.Recipients.Count = 0 Then
                         MsgBox("Please select at least one recipient", MsgBoxStyle.Information, "Missing information")
                         blnContinue = False
@@ -684,7 +682,6 @@ ByRef oTempRecipient As Recipient)
         Dim oTempRecipient As Recipient
 
         Dim frmSendMeeting As New frmSendMeeting
-        frmSendMeeting = New frmSendMeeting
 
         Try
             'check if there are no recipients
@@ -878,7 +875,6 @@ ByRef oTempRecipient As Recipient)
         Const PR_SMTP_ADDRESS As String = "http://schemas.microsoft.com/mapi/proptag/0x39FE001E"
 
         Dim oPA As Outlook.PropertyAccessor = oRecipient.PropertyAccessor
-        Dim strSMTPAddress As String = oPA.GetProperty(PR_SMTP_ADDRESS).ToString()
-        Return strSMTPAddress
+        Return oPA.GetProperty(PR_SMTP_ADDRESS).ToString()
     End Function
 End Class

@@ -73,7 +73,6 @@ Public Class frmSendMeeting
     Private Sub ScaleForm(ByVal WindowsForm As Form)
         Using WindowsFormGraphicsObject As Drawing.Graphics = WindowsForm.CreateGraphics
             Dim xScale As Single = 1.0!
-            Dim yScale As Single = 1.0!
             ' Only the horizontal DPI is used, applied to both axes; at 144 DPI the form scales by
             ' 1.5.
             If WindowsFormGraphicsObject.DpiX > 96.0! Then
