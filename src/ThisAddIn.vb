@@ -33,8 +33,8 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     ''' <summary>
-    ''' Adds one recipient's address or addresses to the To, CC or BCC list, with 1, 2 or 3 choosing
-    ''' the list. Any other value adds nothing. The address entry and the recipient are both
+    ''' Adds one recipient's address or addresses to the To, CC or BCC list, with olTo, olCC or olBCC
+    ''' choosing the list. Any other value adds nothing. The address entry and the recipient are both
     ''' released on the way out, and the caller's variable is set to Nothing, so the caller cannot
     ''' use or release that recipient again after this call.
     ''' </summary>
@@ -72,19 +72,19 @@ ByVal intEmailType As Integer)
                         Dim strToArray() As String = Split(strEmailAddress, ";", , vbTextCompare)
                         ' A result with no ";" is added whole, even when it is empty.
                         If UBound(strToArray) = 0 Then
-                            If intEmailType = 1 Then
+                            If intEmailType = OlMailRecipientType.olTo Then
                                 'add email address for specific email account
                                 frmSendEmail.lstTo.Items.Add(strEmailAddress, True)
                             End If
 
                             ' for the Cc lstCC
-                            If intEmailType = 2 Then
+                            If intEmailType = OlMailRecipientType.olCC Then
                                 'add email address for specific email account
                                 frmSendEmail.lstCC.Items.Add(strEmailAddress, True)
                             End If
 
                             'for the Bcc lstBcc
-                            If intEmailType = 3 Then
+                            If intEmailType = OlMailRecipientType.olBCC Then
                                 'add email address for specific email account
                                 frmSendEmail.lstBCC.Items.Add(strEmailAddress, True)
                             End If
@@ -94,19 +94,19 @@ ByVal intEmailType As Integer)
                             ' it.
                             For intReciept As Integer = 0 To UBound(strToArray)
                                 If strToArray(intReciept) <> "" Then
-                                    If intEmailType = 1 Then
+                                    If intEmailType = OlMailRecipientType.olTo Then
                                         'add email address for specific email account
                                         frmSendEmail.lstTo.Items.Add(strToArray(intReciept), True)
                                     End If
 
                                     ' for the Cc lstCC
-                                    If intEmailType = 2 Then
+                                    If intEmailType = OlMailRecipientType.olCC Then
                                         'add email address for specific email account
                                         frmSendEmail.lstCC.Items.Add(strToArray(intReciept), True)
                                     End If
 
                                     'for the Bcc lstBcc
-                                    If intEmailType = 3 Then
+                                    If intEmailType = OlMailRecipientType.olBCC Then
                                         'add email address for specific email account
                                         frmSendEmail.lstBCC.Items.Add(strToArray(intReciept), True)
                                     End If
@@ -306,7 +306,7 @@ ByRef oTempRecipient As Recipient)
 
                             'if recipient type is 1 then they are a To line user
                             If olTempMailItem.Recipients(intCounter).Type = OlMailRecipientType.olTo Then
-                                PopulateSendEmail(frmSendEmail, oTempRecipient, 1)
+                                PopulateSendEmail(frmSendEmail, oTempRecipient, OlMailRecipientType.olTo)
                             End If
                         Next
                         ' size it to enough for 1-3 users
@@ -334,7 +334,7 @@ ByRef oTempRecipient As Recipient)
                             'if recipient type is 2 then they are a CC line user
                             If olTempMailItem.Recipients(intCounter).Type = OlMailRecipientType.olCC Then
                                 ' add their name and email address to the form
-                                PopulateSendEmail(frmSendEmail, oTempRecipient, 2)
+                                PopulateSendEmail(frmSendEmail, oTempRecipient, OlMailRecipientType.olCC)
                             End If
                         Next
 
@@ -378,7 +378,7 @@ ByRef oTempRecipient As Recipient)
                             'if recipiet type is 3 then it is a BCC line user
                             If olTempMailItem.Recipients(intCounter).Type = OlMailRecipientType.olBCC Then
                                 ' add their name and email address to the form
-                                PopulateSendEmail(frmSendEmail, oTempRecipient, 3)
+                                PopulateSendEmail(frmSendEmail, oTempRecipient, OlMailRecipientType.olBCC)
                             End If
                         Next
 

@@ -17,7 +17,7 @@ Public Class frmSendMeeting
         ' Zero is the non-recurring state; dates and times are editable only for single meetings
         ' and are written back only in that case.
         Select Case oMeeting.RecurrenceState
-            Case 0
+            Case Outlook.OlRecurrenceState.olApptNotRecurring
                 Label1.Enabled = True
                 Label2.Enabled = True
                 DtpStart.Enabled = True
@@ -141,7 +141,7 @@ Public Class frmSendMeeting
 
                 oMeeting = oMeetingItem.GetAssociatedAppointment(True)
                 Select Case oMeeting.RecurrenceState
-                    Case 0
+                    Case Outlook.OlRecurrenceState.olApptNotRecurring
                         ' The date comes from the date picker and the time of day from the time
                         ' picker, so both pickers must be set for the joined value to be right.
                         oMeetingItem.GetAssociatedAppointment(True).Start = Format(DtpStart.Value, "yyyy-MM-dd") & " " & Format(Tstart.Value, "Short Time")
